@@ -987,7 +987,7 @@ namespace AxMultiColumnActiveX
             {
                 throw new AxHost.InvalidActiveXStateException("get_FontBold", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool result = this.ocx.FontBold;
+            bool result = this.ocx.get_FontBold();
             return result;
         }
 
@@ -1000,7 +1000,7 @@ namespace AxMultiColumnActiveX
             {
                 throw new AxHost.InvalidActiveXStateException("get_ColumnHeads", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool result = this.ocx.ColumnHeads;
+            bool result = this.ocx.get_ColumnHeads();
             return result;
         }
 

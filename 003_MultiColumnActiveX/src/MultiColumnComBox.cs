@@ -91,6 +91,101 @@ public interface _MultiColumnComBox
     [DispId(1610809404)]
     [MethodImpl(MethodImplOptions.InternalCall)]
     void Refresh();
+
+    [DispId(1073938432)]
+    string fLogging { get; set; }
+
+    [DispId(1073938436)]
+    short ScreenWidth { get; set; }
+
+    [DispId(1745027102)]
+    object Value { get; set; }
+
+    [DispId(1745027101)]
+    short BoundColumn { get; set; }
+
+    [DispId(1745027100)]
+    string LicenseKey { set; }
+
+    [DispId(1745027098)]
+    int ColumnCount { get; }
+
+    [DispId(1745027097)]
+    string DataField { set; }
+
+    [DispId(1745027096)]
+    object dataSource { set; }
+
+    [DispId(1745027095)]
+    ADODB.Recordset Recordset { get; }
+
+    [DispId(1745027094)]
+    string CnStr { set; }
+
+    [DispId(1745027093)]
+    short ListWidth { get; }
+
+    [DispId(1745027092)]
+    string RowSource { get; set; }
+
+    [DispId(1745027091)]
+    short ListRows { get; set; }
+
+    [DispId(1745027090)]
+    string ColumnWidths { get; set; }
+
+    [DispId(1745027089)]
+    bool AutoExpand { get; set; }
+
+    [DispId(1745027088)]
+    int RowHeight { get; set; }
+
+    [DispId(1745027087)]
+    uint BackColor { get; set; }
+
+    [DispId(1745027086)]
+    uint ForeColor { get; set; }
+
+    [DispId(1745027083)]
+    bool Enabled { get; set; }
+
+    [DispId(1745027082)]
+    mtbAppearance Appearance { get; set; }
+
+    [DispId(1745027081)]
+    stdole.StdFont Font { get; set; }
+
+    [DispId(1745027080)]
+    bool FontItalic { get; set; }
+
+    [DispId(1745027079)]
+    float FontSize { get; set; }
+
+    [DispId(1745027078)]
+    bool FontUnderline { get; set; }
+
+    [DispId(1745027077)]
+    int hwnd { get; }
+
+    [DispId(1745027076)]
+    short SelLength { get; set; }
+
+    [DispId(1745027075)]
+    short SelStart { get; set; }
+
+    [DispId(1745027074)]
+    string SelText { get; set; }
+
+    [DispId(1745027073)]
+    string Text { get; set; }
+
+    [DispId(1745027072)]
+    bool CausesValidation { get; set; }
+
+    [DispId(1745027103)]
+    [MethodImpl(MethodImplOptions.InternalCall)]
+    [return: MarshalAs(UnmanagedType.Struct)]
+    object get_ItemData([In] short RowIndex);
 }
 
 /// <summary>
@@ -257,6 +352,41 @@ public delegate void __MultiColumnComBox_ValidateEventHandler(
 public delegate void __MultiColumnComBox_ZEventHandler();
 
 /// <summary>
+/// The source interface as .NET events; the event provider connects each handler to the control's
+/// connection point.
+/// </summary>
+[ComEventInterface(typeof(__MultiColumnComBox), typeof(__MultiColumnComBox_EventProvider))]
+[TypeLibType(16)]
+[ComVisible(false)]
+public interface __MultiColumnComBox_Event
+{
+    event __MultiColumnComBox_AfterUpdateEventHandler AfterUpdate;
+    event __MultiColumnComBox_BeforeUpdateEventHandler BeforeUpdate;
+    event __MultiColumnComBox_ChangeEventHandler Change;
+    event __MultiColumnComBox_ExitFocusEventHandler ExitFocus;
+    event __MultiColumnComBox_HideEventHandler Hide;
+    event __MultiColumnComBox_KeyDownEventHandler KeyDown;
+    event __MultiColumnComBox_KeyPressEventHandler KeyPress;
+    event __MultiColumnComBox_KeyUpEventHandler KeyUp;
+    event __MultiColumnComBox_NotInListEventHandler NotInList;
+    event __MultiColumnComBox_PaintEventHandler Paint;
+    event __MultiColumnComBox_ResizeEventHandler Resize;
+    event __MultiColumnComBox_ShowEventHandler Show;
+    event __MultiColumnComBox_ValidateEventHandler Validate;
+    event __MultiColumnComBox_ZEventHandler Z;
+}
+
+/// <summary>
+/// The coclass interface: the control's members and its events under one type.
+/// </summary>
+[ComImport]
+[Guid("101E35EB-8A8F-4B26-A471-98512D1261A1")]
+[CoClass(typeof(MultiColumnComBoxClass))]
+public interface MultiColumnComBox : _MultiColumnComBox, __MultiColumnComBox_Event
+{
+}
+
+/// <summary>
 /// The source interface name ends in two null characters, which the ComSourceInterfaces list format
 /// requires.
 /// </summary>
@@ -331,4 +461,114 @@ public class MultiColumnComBoxClass : _MultiColumnComBox, MultiColumnComBox, __M
     [MethodImpl(MethodImplOptions.InternalCall)]
     [DispId(1610809404)]
     public virtual extern void Refresh();
+
+    [DispId(1073938432)]
+    public virtual extern string fLogging { get; set; }
+
+    [DispId(1073938436)]
+    public virtual extern short ScreenWidth { get; set; }
+
+    [DispId(1745027102)]
+    public virtual extern object Value { get; set; }
+
+    [DispId(1745027101)]
+    public virtual extern short BoundColumn { get; set; }
+
+    [DispId(1745027100)]
+    public virtual extern string LicenseKey { set; }
+
+    [DispId(1745027098)]
+    public virtual extern int ColumnCount { get; }
+
+    [DispId(1745027097)]
+    public virtual extern string DataField { set; }
+
+    [DispId(1745027096)]
+    public virtual extern object dataSource { set; }
+
+    [DispId(1745027095)]
+    public virtual extern ADODB.Recordset Recordset { get; }
+
+    [DispId(1745027094)]
+    public virtual extern string CnStr { set; }
+
+    [DispId(1745027093)]
+    public virtual extern short ListWidth { get; }
+
+    [DispId(1745027092)]
+    public virtual extern string RowSource { get; set; }
+
+    [DispId(1745027091)]
+    public virtual extern short ListRows { get; set; }
+
+    [DispId(1745027090)]
+    public virtual extern string ColumnWidths { get; set; }
+
+    [DispId(1745027089)]
+    public virtual extern bool AutoExpand { get; set; }
+
+    [DispId(1745027088)]
+    public virtual extern int RowHeight { get; set; }
+
+    [DispId(1745027087)]
+    public virtual extern uint BackColor { get; set; }
+
+    [DispId(1745027086)]
+    public virtual extern uint ForeColor { get; set; }
+
+    [DispId(1745027083)]
+    public virtual extern bool Enabled { get; set; }
+
+    [DispId(1745027082)]
+    public virtual extern mtbAppearance Appearance { get; set; }
+
+    [DispId(1745027081)]
+    public virtual extern stdole.StdFont Font { get; set; }
+
+    [DispId(1745027080)]
+    public virtual extern bool FontItalic { get; set; }
+
+    [DispId(1745027079)]
+    public virtual extern float FontSize { get; set; }
+
+    [DispId(1745027078)]
+    public virtual extern bool FontUnderline { get; set; }
+
+    [DispId(1745027077)]
+    public virtual extern int hwnd { get; }
+
+    [DispId(1745027076)]
+    public virtual extern short SelLength { get; set; }
+
+    [DispId(1745027075)]
+    public virtual extern short SelStart { get; set; }
+
+    [DispId(1745027074)]
+    public virtual extern string SelText { get; set; }
+
+    [DispId(1745027073)]
+    public virtual extern string Text { get; set; }
+
+    [DispId(1745027072)]
+    public virtual extern bool CausesValidation { get; set; }
+
+    [MethodImpl(MethodImplOptions.InternalCall)]
+    [return: MarshalAs(UnmanagedType.Struct)]
+    [DispId(1745027103)]
+    public virtual extern object get_ItemData([In] short RowIndex);
+
+    public virtual extern event __MultiColumnComBox_AfterUpdateEventHandler AfterUpdate;
+    public virtual extern event __MultiColumnComBox_BeforeUpdateEventHandler BeforeUpdate;
+    public virtual extern event __MultiColumnComBox_ChangeEventHandler Change;
+    public virtual extern event __MultiColumnComBox_ExitFocusEventHandler ExitFocus;
+    public virtual extern event __MultiColumnComBox_HideEventHandler Hide;
+    public virtual extern event __MultiColumnComBox_KeyDownEventHandler KeyDown;
+    public virtual extern event __MultiColumnComBox_KeyPressEventHandler KeyPress;
+    public virtual extern event __MultiColumnComBox_KeyUpEventHandler KeyUp;
+    public virtual extern event __MultiColumnComBox_NotInListEventHandler NotInList;
+    public virtual extern event __MultiColumnComBox_PaintEventHandler Paint;
+    public virtual extern event __MultiColumnComBox_ResizeEventHandler Resize;
+    public virtual extern event __MultiColumnComBox_ShowEventHandler Show;
+    public virtual extern event __MultiColumnComBox_ValidateEventHandler Validate;
+    public virtual extern event __MultiColumnComBox_ZEventHandler Z;
 }
