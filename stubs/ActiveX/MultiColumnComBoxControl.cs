@@ -24,7 +24,7 @@ namespace Stubs
 
         private readonly TextBox box = new TextBox { Dock = DockStyle.Fill };
         private readonly Form popup = new Form { FormBorderStyle = FormBorderStyle.None, ShowInTaskbar = false, StartPosition = FormStartPosition.Manual, TopMost = true };
-        private readonly ListBox list = new ListBox { Dock = DockStyle.Fill, DrawMode = DrawMode.OwnerDrawFixed, IntegralHeight = false, TabStop = false };
+        private readonly ListBox list = new ListBox { Dock = DockStyle.Fill, DrawMode = DrawMode.OwnerDrawFixed, IntegralHeight = false };
         private readonly Panel heads = new Panel { Dock = DockStyle.Top };
         private readonly Dictionary<int, __MultiColumnComBox> sinks = new Dictionary<int, __MultiColumnComBox>();
         private int lastCookie;
@@ -294,7 +294,7 @@ namespace Stubs
             }
         }
 
-        private int Shown => Math.Max(0, Array.FindIndex(Widths(), width => width > 0));
+        private int ShownColumn => Math.Max(0, Array.FindIndex(Widths(), width => width > 0));
 
         private int FindRow(int column, object value)
         {
@@ -311,7 +311,7 @@ namespace Stubs
         private void Choose(int row)
         {
             chosen = row;
-            Text = row < 0 ? "" : Convert.ToString(rows[Shown, row]);
+            Text = row < 0 ? "" : Convert.ToString(rows[ShownColumn, row]);
             committed = box.Text;
         }
 
@@ -365,7 +365,7 @@ namespace Stubs
             {
                 return;
             }
-            int row = FindRow(Shown, box.Text);
+            int row = FindRow(ShownColumn, box.Text);
             if (row >= 0)
             {
                 CommitRow(row);
@@ -394,7 +394,7 @@ namespace Stubs
             string typed = box.Text.Substring(0, box.SelectionStart) + typedChar;
             string rest = box.Text.Substring(box.SelectionStart + box.SelectionLength);
             string match = !AutoExpand || rest != "" ? null : Enumerable.Range(0, rows.GetLength(1))
-                .Select(row => Convert.ToString(rows[Shown, row]))
+                .Select(row => Convert.ToString(rows[ShownColumn, row]))
                 .FirstOrDefault(shown => shown.StartsWith(typed, StringComparison.OrdinalIgnoreCase));
             box.Text = match == null ? typed + rest : typed + match.Substring(typed.Length);
             box.Select(typed.Length, match == null ? 0 : match.Length - typed.Length);
