@@ -393,8 +393,9 @@ namespace Stubs
         {
             string typed = box.Text.Substring(0, box.SelectionStart) + typedChar;
             string rest = box.Text.Substring(box.SelectionStart + box.SelectionLength);
+            int shownColumn = ShownColumn;
             string match = !AutoExpand || rest != "" ? null : Enumerable.Range(0, rows.GetLength(1))
-                .Select(row => Convert.ToString(rows[ShownColumn, row]))
+                .Select(row => Convert.ToString(rows[shownColumn, row]))
                 .FirstOrDefault(shown => shown.StartsWith(typed, StringComparison.OrdinalIgnoreCase));
             box.Text = match == null ? typed + rest : typed + match.Substring(typed.Length);
             box.Select(typed.Length, match == null ? 0 : match.Length - typed.Length);
