@@ -46,7 +46,7 @@ Public Class frmContacts
     End Sub
 
     Private Sub MccSearchContact_AfterUpdate(ByVal sender As Object, ByVal e As System.EventArgs) Handles MccSearchContact.AfterUpdate
-        MsgBox("AfterUpdate event occurs with MccSearchContact.Value = " & MccSearchContact.Value & " and MccSearchContact.get_ValueOfColumn(1) = " & MccSearchContact.get_ValueOfColumn(2), vbInformation)
+        MsgBox("AfterUpdate event occurs with MccSearchContact.Value = " & MccSearchContact.Value & " and MccSearchContact.get_ValueOfColumn(2) = " & MccSearchContact.get_ValueOfColumn(2), vbInformation)
     End Sub
 
     Private Sub MccSearchContact_KeyDownEvent(ByVal sender As System.Object, ByVal e As AxMultiColumnActiveX.__MultiColumnComBox_KeyDownEvent) Handles MccSearchContact.KeyDownEvent

@@ -59,7 +59,7 @@ Public Class frmContactsTests
         Assert.True(WaitFor(Function() Application.OpenForms.Count = 2))
         Dim list = Application.OpenForms.Cast(Of Form)().Single(Function(shown) shown IsNot form)
         Dim message = AnswerMessageBox(Sub() Xdotool($"mousemove {list.Left + 20} {list.Top + combo.RowHeight * 3 + combo.RowHeight \ 2} click 1"))
-        Assert.Equal("AfterUpdate event occurs with MccSearchContact.Value = 1 and MccSearchContact.get_ValueOfColumn(1) = Peeters Jan", message)
+        Assert.Equal("AfterUpdate event occurs with MccSearchContact.Value = 1 and MccSearchContact.get_ValueOfColumn(2) = Peeters Jan", message)
     End Sub
 
     <Fact>
