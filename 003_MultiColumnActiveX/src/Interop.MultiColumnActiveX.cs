@@ -72,31 +72,31 @@ namespace MultiColumnActiveX {
         public void AfterUpdate() {
             // Every event method follows the same rule: with no handler attached, the call returns
             // at once and nothing is raised.
-            if ((this.m_AfterUpdateDelegate != null)) {
+            if (this.m_AfterUpdateDelegate != null) {
                 this.m_AfterUpdateDelegate();
             }
         }
         
         public void BeforeUpdate() {
-            if ((this.m_BeforeUpdateDelegate != null)) {
+            if (this.m_BeforeUpdateDelegate != null) {
                 this.m_BeforeUpdateDelegate();
             }
         }
         
         public void Change() {
-            if ((this.m_ChangeDelegate != null)) {
+            if (this.m_ChangeDelegate != null) {
                 this.m_ChangeDelegate();
             }
         }
         
         public void ExitFocus() {
-            if ((this.m_ExitFocusDelegate != null)) {
+            if (this.m_ExitFocusDelegate != null) {
                 this.m_ExitFocusDelegate();
             }
         }
         
         public void Hide() {
-            if ((this.m_HideDelegate != null)) {
+            if (this.m_HideDelegate != null) {
                 this.m_HideDelegate();
             }
         }
@@ -106,7 +106,7 @@ namespace MultiColumnActiveX {
         /// them are seen by the caller.
         /// </summary>
         public void KeyDown(ref short keyCode, ref short shift) {
-            if ((this.m_KeyDownDelegate != null)) {
+            if (this.m_KeyDownDelegate != null) {
                 this.m_KeyDownDelegate(ref keyCode, ref shift);
             }
         }
@@ -116,13 +116,13 @@ namespace MultiColumnActiveX {
         /// receives back, for example replacing one character code with another.
         /// </summary>
         public void KeyPress(ref short keyAscii) {
-            if ((this.m_KeyPressDelegate != null)) {
+            if (this.m_KeyPressDelegate != null) {
                 this.m_KeyPressDelegate(ref keyAscii);
             }
         }
         
         public void KeyUp(ref short keyCode, ref short shift) {
-            if ((this.m_KeyUpDelegate != null)) {
+            if (this.m_KeyUpDelegate != null) {
                 this.m_KeyUpDelegate(ref keyCode, ref shift);
             }
         }
@@ -132,25 +132,25 @@ namespace MultiColumnActiveX {
         /// value once this call returns.
         /// </summary>
         public void NotInList(ref string newData) {
-            if ((this.m_NotInListDelegate != null)) {
+            if (this.m_NotInListDelegate != null) {
                 this.m_NotInListDelegate(ref newData);
             }
         }
         
         public void Paint() {
-            if ((this.m_PaintDelegate != null)) {
+            if (this.m_PaintDelegate != null) {
                 this.m_PaintDelegate();
             }
         }
         
         public void Resize() {
-            if ((this.m_ResizeDelegate != null)) {
+            if (this.m_ResizeDelegate != null) {
                 this.m_ResizeDelegate();
             }
         }
         
         public void Show() {
-            if ((this.m_ShowDelegate != null)) {
+            if (this.m_ShowDelegate != null) {
                 this.m_ShowDelegate();
             }
         }
@@ -161,7 +161,7 @@ namespace MultiColumnActiveX {
         /// goes back exactly as the control sent it.
         /// </summary>
         public void Validate(ref bool cancel) {
-            if ((this.m_ValidateDelegate != null)) {
+            if (this.m_ValidateDelegate != null) {
                 this.m_ValidateDelegate(ref cancel);
             }
         }
@@ -171,7 +171,7 @@ namespace MultiColumnActiveX {
         /// not null.
         /// </summary>
         public void Z() {
-            if ((this.m_ZDelegate != null)) {
+            if (this.m_ZDelegate != null) {
                 this.m_ZDelegate();
             }
         }

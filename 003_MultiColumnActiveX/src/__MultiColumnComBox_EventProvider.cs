@@ -33,11 +33,8 @@ namespace MultiColumnActiveX
 		/// </summary>
 		private void  Init ()
 		{
-			IConnectionPoint pCP = null;
-			Guid tmp = new Guid(new byte[]{0x56, 0x8, 0xb4, 0x38, 0xf3, 0xbb, 0xfd, 0x47, 0x98, 0x27, 0xf8, 0x7e, 0x78, 0x87, 0xfc, 0xc4});
-			m_ConnectionPointContainer.FindConnectionPoint(ref tmp, out pCP);
-			// The out value is already an IConnectionPoint, so this cast only stores it.
-			m_ConnectionPoint = (IConnectionPoint) pCP;
+			Guid eventInterfaceId = typeof(__MultiColumnComBox).GUID;
+			m_ConnectionPointContainer.FindConnectionPoint(ref eventInterfaceId, out m_ConnectionPoint);
 			this.m_aEventSinkHelpers = new ArrayList();
 		}
 		
@@ -102,7 +99,7 @@ namespace MultiColumnActiveX
 							__MultiColumnComBox_SinkHelper sinkHelper = (__MultiColumnComBox_SinkHelper) m_aEventSinkHelpers[index];
 							// Helpers created for other events have this field null, so the null
 							// test skips them before Equals is called.
-							if (sinkHelper.m_AfterUpdateDelegate != null && sinkHelper.m_AfterUpdateDelegate.Equals(handler) == true)
+							if (sinkHelper.m_AfterUpdateDelegate != null && sinkHelper.m_AfterUpdateDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -172,7 +169,7 @@ namespace MultiColumnActiveX
 						do 
 						{
 							__MultiColumnComBox_SinkHelper sinkHelper = (__MultiColumnComBox_SinkHelper) m_aEventSinkHelpers[index];
-							if (sinkHelper.m_BeforeUpdateDelegate != null && sinkHelper.m_BeforeUpdateDelegate.Equals(handler) == true)
+							if (sinkHelper.m_BeforeUpdateDelegate != null && sinkHelper.m_BeforeUpdateDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -236,7 +233,7 @@ namespace MultiColumnActiveX
 						do 
 						{
 							__MultiColumnComBox_SinkHelper sinkHelper = (__MultiColumnComBox_SinkHelper) m_aEventSinkHelpers[index];
-							if (sinkHelper.m_ChangeDelegate != null && sinkHelper.m_ChangeDelegate.Equals(handler) == true)
+							if (sinkHelper.m_ChangeDelegate != null && sinkHelper.m_ChangeDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -300,7 +297,7 @@ namespace MultiColumnActiveX
 						do 
 						{
 							__MultiColumnComBox_SinkHelper sinkHelper = (__MultiColumnComBox_SinkHelper) m_aEventSinkHelpers[index];
-							if (sinkHelper.m_ExitFocusDelegate != null && sinkHelper.m_ExitFocusDelegate.Equals(handler) == true)
+							if (sinkHelper.m_ExitFocusDelegate != null && sinkHelper.m_ExitFocusDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -364,7 +361,7 @@ namespace MultiColumnActiveX
 						do 
 						{
 							__MultiColumnComBox_SinkHelper sinkHelper = (__MultiColumnComBox_SinkHelper) m_aEventSinkHelpers[index];
-							if (sinkHelper.m_HideDelegate != null && sinkHelper.m_HideDelegate.Equals(handler) == true)
+							if (sinkHelper.m_HideDelegate != null && sinkHelper.m_HideDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -428,7 +425,7 @@ namespace MultiColumnActiveX
 						do 
 						{
 							__MultiColumnComBox_SinkHelper sinkHelper = (__MultiColumnComBox_SinkHelper) m_aEventSinkHelpers[index];
-							if (sinkHelper.m_KeyDownDelegate != null && sinkHelper.m_KeyDownDelegate.Equals(handler) == true)
+							if (sinkHelper.m_KeyDownDelegate != null && sinkHelper.m_KeyDownDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -492,7 +489,7 @@ namespace MultiColumnActiveX
 						do 
 						{
 							__MultiColumnComBox_SinkHelper sinkHelper = (__MultiColumnComBox_SinkHelper) m_aEventSinkHelpers[index];
-							if (sinkHelper.m_KeyPressDelegate != null && sinkHelper.m_KeyPressDelegate.Equals(handler) == true)
+							if (sinkHelper.m_KeyPressDelegate != null && sinkHelper.m_KeyPressDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -556,7 +553,7 @@ namespace MultiColumnActiveX
 						do 
 						{
 							__MultiColumnComBox_SinkHelper sinkHelper = (__MultiColumnComBox_SinkHelper) m_aEventSinkHelpers[index];
-							if (sinkHelper.m_KeyUpDelegate != null && sinkHelper.m_KeyUpDelegate.Equals(handler) == true)
+							if (sinkHelper.m_KeyUpDelegate != null && sinkHelper.m_KeyUpDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -620,7 +617,7 @@ namespace MultiColumnActiveX
 						do 
 						{
 							__MultiColumnComBox_SinkHelper sinkHelper = (__MultiColumnComBox_SinkHelper) m_aEventSinkHelpers[index];
-							if (sinkHelper.m_NotInListDelegate != null && sinkHelper.m_NotInListDelegate.Equals(handler) == true)
+							if (sinkHelper.m_NotInListDelegate != null && sinkHelper.m_NotInListDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -684,7 +681,7 @@ namespace MultiColumnActiveX
 						do 
 						{
 							__MultiColumnComBox_SinkHelper sinkHelper = (__MultiColumnComBox_SinkHelper) m_aEventSinkHelpers[index];
-							if (sinkHelper.m_PaintDelegate != null && sinkHelper.m_PaintDelegate.Equals(handler) == true)
+							if (sinkHelper.m_PaintDelegate != null && sinkHelper.m_PaintDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -748,7 +745,7 @@ namespace MultiColumnActiveX
 						do 
 						{
 							__MultiColumnComBox_SinkHelper sinkHelper = (__MultiColumnComBox_SinkHelper) m_aEventSinkHelpers[index];
-							if (sinkHelper.m_ResizeDelegate != null && sinkHelper.m_ResizeDelegate.Equals(handler) == true)
+							if (sinkHelper.m_ResizeDelegate != null && sinkHelper.m_ResizeDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -812,7 +809,7 @@ namespace MultiColumnActiveX
 						do 
 						{
 							__MultiColumnComBox_SinkHelper sinkHelper = (__MultiColumnComBox_SinkHelper) m_aEventSinkHelpers[index];
-							if (sinkHelper.m_ShowDelegate != null && sinkHelper.m_ShowDelegate.Equals(handler) == true)
+							if (sinkHelper.m_ShowDelegate != null && sinkHelper.m_ShowDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -876,7 +873,7 @@ namespace MultiColumnActiveX
 						do 
 						{
 							__MultiColumnComBox_SinkHelper sinkHelper = (__MultiColumnComBox_SinkHelper) m_aEventSinkHelpers[index];
-							if (sinkHelper.m_ValidateDelegate != null && sinkHelper.m_ValidateDelegate.Equals(handler) == true)
+							if (sinkHelper.m_ValidateDelegate != null && sinkHelper.m_ValidateDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -940,7 +937,7 @@ namespace MultiColumnActiveX
 						do 
 						{
 							__MultiColumnComBox_SinkHelper sinkHelper = (__MultiColumnComBox_SinkHelper) m_aEventSinkHelpers[index];
-							if (sinkHelper.m_ZDelegate != null && sinkHelper.m_ZDelegate.Equals(handler) == true)
+							if (sinkHelper.m_ZDelegate != null && sinkHelper.m_ZDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(index);
 								this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
