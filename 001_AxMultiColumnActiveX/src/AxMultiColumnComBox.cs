@@ -963,8 +963,7 @@ namespace AxMultiColumnActiveX
             {
                 throw new AxHost.InvalidActiveXStateException("get_ItemData", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            object result = this.ocx.get_ItemData(rowIndex);
-            return result;
+            return this.ocx.get_ItemData(rowIndex);
         }
 
         public virtual object get_ValueOfColumn(int columnNbr)
@@ -973,8 +972,7 @@ namespace AxMultiColumnActiveX
             {
                 throw new AxHost.InvalidActiveXStateException("get_ValueOfColumn", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            object result = this.ocx.get_ValueOfColumn(columnNbr);
-            return result;
+            return this.ocx.get_ValueOfColumn(columnNbr);
         }
 
         /// <summary>
@@ -987,8 +985,7 @@ namespace AxMultiColumnActiveX
             {
                 throw new AxHost.InvalidActiveXStateException("get_FontBold", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool result = this.ocx.get_FontBold();
-            return result;
+            return this.ocx.get_FontBold();
         }
 
         /// <summary>
@@ -1000,8 +997,7 @@ namespace AxMultiColumnActiveX
             {
                 throw new AxHost.InvalidActiveXStateException("get_ColumnHeads", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool result = this.ocx.get_ColumnHeads();
-            return result;
+            return this.ocx.get_ColumnHeads();
         }
 
         public virtual void Clear()
@@ -1023,7 +1019,7 @@ namespace AxMultiColumnActiveX
             // Type.Missing and the call goes through reflection; COM treats Type.Missing as
             // "argument omitted" and lets the control apply its own defaults for flags, position
             // and default item.
-            object[] array = new object[]
+            object[] arguments = new object[]
             {
                 menu,
                 Type.Missing,
@@ -1031,13 +1027,12 @@ namespace AxMultiColumnActiveX
                 Type.Missing,
                 Type.Missing
             };
-            Type typeFromHandle = typeof(MultiColumnActiveX._MultiColumnComBox);
             // GetMethod by name would throw AmbiguousMatchException if the interface ever gained a
             // second PopupMenu overload, and returns null if the name changes.
-            MethodInfo method = typeFromHandle.GetMethod("PopupMenu");
+            MethodInfo method = typeof(MultiColumnActiveX._MultiColumnComBox).GetMethod("PopupMenu");
             // Reflection wraps any error raised by the control in TargetInvocationException,
             // unlike the five-argument overload, which lets the COM exception surface directly.
-            method.Invoke(this.ocx, array);
+            method.Invoke(this.ocx, arguments);
         }
 
         public virtual void PopupMenu(object menu, object flags, object x, object y, object defaultMenu)

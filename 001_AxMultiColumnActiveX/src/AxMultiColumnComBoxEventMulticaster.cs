@@ -1,9 +1,4 @@
-using System;
-using System.Drawing.Design;
-using System.Security.Permissions;
 using System.Runtime.InteropServices;
-using System.Windows.Forms;
-using System.Security;
 namespace AxMultiColumnActiveX
 {
     /// <summary>
