@@ -4,7 +4,7 @@ using System.Runtime.InteropServices;
 namespace MultiColumnActiveX;
 
 [ComImport]
-[TypeLibType(4304)]
+[TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
 [Guid("101E35EB-8A8F-4B26-A471-98512D1261A1")]
 public interface _MultiColumnComBox
 {
@@ -193,7 +193,7 @@ public interface _MultiColumnComBox
 /// </summary>
 [ComImport]
 [Guid("38B40856-BBF3-47FD-9827-F87E7887FCC4")]
-[TypeLibType(4240)]
+[TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
 [InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
 public interface __MultiColumnComBox
 {
@@ -356,7 +356,7 @@ public delegate void __MultiColumnComBox_ZEventHandler();
 /// connection point.
 /// </summary>
 [ComEventInterface(typeof(__MultiColumnComBox), typeof(__MultiColumnComBox_EventProvider))]
-[TypeLibType(16)]
+[TypeLibType(TypeLibTypeFlags.FHidden)]
 [ComVisible(false)]
 public interface __MultiColumnComBox_Event
 {
